@@ -1,0 +1,83 @@
+Imports System.Reflection
+Imports C1.Win.C1FlexGrid.Classic
+
+''' <summary>
+''' Drives the program as a user would: each test starts behind the password check on its own
+''' copy of the shipped data file, answers modal dialogs from a timer, and clicks grid cells.
+''' </summary>
+Friend Module Driver
+
+    ''' <summary>
+    ''' Points the program at a fresh copy of the shipped data file and loads it, as Sub Main does.
+    ''' </summary>
+    Friend Function NewData() As String
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".xml")
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Cpath.xml"), strFile)
+        XML_FILE_NAME = strFile
+        gmyDB = New Cpath
+        gmyDB.ReadXml(strFile)
+        Return strFile
+    End Function
+
+    ''' <summary>
+    ''' Runs pAction; each modal form it opens is handed, in turn, to the next handler. The handler
+    ''' runs from the form's message queue, so it may open further dialogs itself.
+    ''' </summary>
+    Friend Sub WithDialogs(ByVal pAction As Action, ByVal ParamArray pHandlers() As Action(Of Form))
+        Dim queue As New Queue(Of Action(Of Form))(pHandlers)
+        Dim handled As New List(Of Form)
+        For Each f As Form In Application.OpenForms
+            handled.Add(f)
+        Next
+        Dim t As New Timer
+        t.Interval = 150
+        AddHandler t.Tick,
+            Sub()
+                If queue.Count = 0 Then Return
+                For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+                    Dim f As Form = Application.OpenForms(i)
+                    If f.Visible AndAlso Not handled.Contains(f) Then
+                        handled.Add(f)
+                        Dim h As Action(Of Form) = queue.Dequeue()
+                        f.BeginInvoke(h, f)
+                        Exit For
+                    End If
+                Next
+            End Sub
+        t.Start()
+        Try
+            pAction()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        Assert.Equal(0, queue.Count)
+    End Sub
+
+    ''' <summary>The text of a MessageBox form (Mono's keeps it in a private field).</summary>
+    Friend Function MessageText(ByVal f As Form) As String
+        Dim fi As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Return CStr(fi.GetValue(f))
+    End Function
+
+    ''' <summary>Answers a MessageBox with pResult, after checking its caption.</summary>
+    Friend Function Answer(ByVal pCaption As String, ByVal pResult As DialogResult) As Action(Of Form)
+        Return Sub(f As Form)
+                   Assert.Equal(pCaption, f.Text)
+                   f.DialogResult = pResult
+               End Sub
+    End Function
+
+    Friend Function Find(Of T As Control)(ByVal pParent As Control, ByVal pName As String) As T
+        Return CType(pParent.Controls.Find(pName, True)(0), T)
+    End Function
+
+    Friend Sub Invoke(ByVal pTarget As Object, ByVal pMethod As String, ByVal ParamArray pArgs() As Object)
+        pTarget.GetType().GetMethod(pMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(pTarget, pArgs)
+    End Sub
+
+    Friend Function GetField(ByVal pTarget As Object, ByVal pField As String) As Object
+        Return pTarget.GetType().GetField(pField, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(pTarget)
+    End Function
+
+End Module
