@@ -592,7 +592,7 @@ Namespace C1.Win.C1FlexGrid.Classic
         End Sub
 
         ''' <summary>Fills, outlines and writes one (possibly merged) cell; a merged cell uses its first row's attributes
-        ''' and centres its text in the part inside the pane.</summary>
+        ''' and centres its text vertically in the part inside the pane.</summary>
         Private Sub DrawCell(g As Graphics, r As Integer, c As Integer, rect As Rectangle, pane As Rectangle)
             Dim cell As Cell = cells(r)(c)
             Dim isFixed As Boolean = r < FixedRows OrElse c < mFixedCols
@@ -608,7 +608,7 @@ Namespace C1.Win.C1FlexGrid.Classic
             Dim shown As Rectangle = Rectangle.Intersect(rect, pane)
             Using sf As StringFormat = CellFormat(cell.Align = AlignmentSettings.flexAlignCenterCenter),
                   fore As New SolidBrush(If(isFixed, mForeColorFixed, ForeColor))
-                g.DrawString(cell.Text, Font, fore, New RectangleF(shown.X + Pad, shown.Y, shown.Width - 2 * Pad, shown.Height), sf)
+                g.DrawString(cell.Text, Font, fore, New RectangleF(rect.X + Pad, shown.Y, rect.Width - 2 * Pad, shown.Height), sf)
             End Using
         End Sub
 #End Region
