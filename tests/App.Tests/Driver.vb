@@ -26,6 +26,7 @@ Friend Module Driver
     Friend Sub WithDialogs(ByVal pAction As Action, ByVal ParamArray pHandlers() As Action(Of Form))
         Dim queue As New Queue(Of Action(Of Form))(pHandlers)
         Dim handled As New List(Of Form)
+        Dim unexpected As New List(Of String)
         For Each f As Form In Application.OpenForms
             handled.Add(f)
         Next
@@ -33,12 +34,16 @@ Friend Module Driver
         t.Interval = 150
         AddHandler t.Tick,
             Sub()
-                If queue.Count = 0 Then Return
                 For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
                     Dim f As Form = Application.OpenForms(i)
                     If f.Visible AndAlso Not handled.Contains(f) Then
                         handled.Add(f)
-                        Dim h As Action(Of Form) = queue.Dequeue()
+                        ' A form that no handler expects is closed and fails the test.
+                        Dim h As Action(Of Form) = If(queue.Count > 0, queue.Dequeue(),
+                            Sub(x As Form)
+                                unexpected.Add(x.Text)
+                                x.DialogResult = DialogResult.Cancel
+                            End Sub)
                         f.BeginInvoke(h, f)
                         Exit For
                     End If
@@ -52,6 +57,7 @@ Friend Module Driver
             t.Dispose()
         End Try
         Assert.Equal(0, queue.Count)
+        Assert.Empty(unexpected)
     End Sub
 
     ''' <summary>The text of a MessageBox form (Mono's keeps it in a private field).</summary>
@@ -79,5 +85,34 @@ Friend Module Driver
     Friend Function GetField(ByVal pTarget As Object, ByVal pField As String) As Object
         Return pTarget.GetType().GetField(pField, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(pTarget)
     End Function
+
+    ''' <summary>
+    ''' Clicks cell (pintRow, pintCol) as the mouse would: the grid finds the cell under the
+    ''' pointer, then MouseDown and MouseUp follow, and DoubleClick when asked.
+    ''' </summary>
+    Friend Sub ClickCell(ByVal grid As C1FlexGridClassic, ByVal pintRow As Integer, ByVal pintCol As Integer, Optional ByVal pblnDouble As Boolean = False, Optional ByVal pButton As MouseButtons = MouseButtons.Left)
+        Dim x As Integer = -1
+        Dim y As Integer = -1
+        If pintRow > 0 And (pintRow < grid.TopRow Or pintRow >= grid.BottomRow) Then grid.TopRow = pintRow
+        If pintCol > 1 And (pintCol < grid.LeftCol Or pintCol >= grid.RightCol) Then grid.LeftCol = pintCol
+        For i As Integer = 1 To grid.ClientSize.Height - 1
+            Invoke(grid, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 1, i, 0))
+            If grid.MouseRow = pintRow Then y = i : Exit For
+        Next
+        For i As Integer = 1 To grid.ClientSize.Width - 1
+            Invoke(grid, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, i, y, 0))
+            If grid.MouseCol = pintCol Then x = i : Exit For
+        Next
+        Assert.True(x >= 0 And y >= 0, "cell not on screen")
+        Invoke(grid, "OnMouseDown", New MouseEventArgs(pButton, 1, x, y, 0))
+        Invoke(grid, "OnMouseUp", New MouseEventArgs(pButton, 1, x, y, 0))
+        If pblnDouble Then Invoke(grid, "OnDoubleClick", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Clicks row pintIndex of a list, as the mouse would.</summary>
+    Friend Sub ClickItem(ByVal lvw As ListView, ByVal pintIndex As Integer)
+        lvw.Items(pintIndex).Selected = True
+        Invoke(lvw, "OnClick", EventArgs.Empty)
+    End Sub
 
 End Module
