@@ -394,6 +394,8 @@ Friend Class frmEntPath
             mnuClear.Enabled = blnSelected
             mnuInsert.Visible = blnSelected
             mnuDelete.Visible = blnSelected
+            mnuInsert.Enabled = blnSelected
+            mnuDelete.Enabled = blnSelected
 
             mnuInsert.Text = "分類を挿入(&D)"
             mnuDelete.Text = "分類を削除(&D)"
@@ -1195,6 +1197,7 @@ FUNC_END:
         For i = 1 To mintRow - 1
             If vsfGld.get_TextMatrix(i, 0) <> varBunrui Then
                 intBunruiSu = intBunruiSu + 1
+                varBunrui = vsfGld.get_TextMatrix(i, 0)
             End If
         Next i
         intBunruiSu = intBunruiSu + 1

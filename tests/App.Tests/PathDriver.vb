@@ -4,7 +4,7 @@
 Friend Module PathDriver
 
     ''' <summary>
-    ''' A fresh data file with two diseases of 内科 (10 days, and 0 days), two categories and items
+    ''' A fresh data file with two diseases of 内科 (10 days, and 0 days), one of 外科 (12 days), two categories and items
     ''' of the four types; returns frmEntPath started as the program starts it, shown.
     ''' </summary>
     Friend Function StartEditor() As frmEntPath
@@ -12,6 +12,7 @@ Friend Module PathDriver
         With gmyDB
             .疾病マスタ.Rows.Add("01", "D01", "肺炎", 10)
             .疾病マスタ.Rows.Add("01", "D02", "胃潰瘍", 0)
+            .疾病マスタ.Rows.Add("02", "D03", "骨折", 12)
             .パス分類名マスタ.Rows.Add("B1", "観察")
             .パス分類名マスタ.Rows.Add("B2", "処置")
             .パス項目マスタ.Rows.Add("B1", "I1", "意識", "ｲ", 1, False, "", 0)
