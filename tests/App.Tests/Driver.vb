@@ -27,6 +27,7 @@ Friend Module Driver
         Dim queue As New Queue(Of Action(Of Form))(pHandlers)
         Dim handled As New List(Of Form)
         Dim unexpected As New List(Of String)
+        Dim errors As New List(Of Exception)
         For Each f As Form In Application.OpenForms
             handled.Add(f)
         Next
@@ -44,7 +45,16 @@ Friend Module Driver
                                 unexpected.Add(x.Text)
                                 x.DialogResult = DialogResult.Cancel
                             End Sub)
-                        f.BeginInvoke(h, f)
+                        ' A handler that fails closes its form and fails the test.
+                        f.BeginInvoke(New Action(Sub()
+                                                     Try
+                                                         h(f)
+                                                     Catch ex As Exception
+                                                         errors.Add(ex)
+                                                         f.DialogResult = DialogResult.Cancel
+                                                         f.Close()
+                                                     End Try
+                                                 End Sub))
                         Exit For
                     End If
                 Next
@@ -56,6 +66,7 @@ Friend Module Driver
             t.Stop()
             t.Dispose()
         End Try
+        If errors.Count > 0 Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(errors(0)).Throw()
         Assert.Equal(0, queue.Count)
         Assert.Empty(unexpected)
     End Sub
