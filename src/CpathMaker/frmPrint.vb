@@ -147,14 +147,16 @@ Public Class frmPrint
                 '                       が表示されます）
                 .AllowPrinter = True
                 ' Each stored margin is scaled by 2.54 before the dialog shows it. Example: 100 is
-                ' handed over as 254.
+                ' handed over as 254. Mono's dialog converts the units itself, so there they go as
+                ' stored.
                 .Document = doc
+                Dim sngScale As Single = CSng(IIf(Type.GetType("Mono.Runtime") Is Nothing, 2.54, 1))
 
                 'mm->1/100インチ
-                .PageSettings.Margins.Bottom = CInt(storedPageSettings.Margins.Bottom * 2.54)
-                .PageSettings.Margins.Top = CInt(storedPageSettings.Margins.Top * 2.54)
-                .PageSettings.Margins.Right = CInt(storedPageSettings.Margins.Right * 2.54)
-                .PageSettings.Margins.Left = CInt(storedPageSettings.Margins.Left * 2.54)
+                .PageSettings.Margins.Bottom = CInt(storedPageSettings.Margins.Bottom * sngScale)
+                .PageSettings.Margins.Top = CInt(storedPageSettings.Margins.Top * sngScale)
+                .PageSettings.Margins.Right = CInt(storedPageSettings.Margins.Right * sngScale)
+                .PageSettings.Margins.Left = CInt(storedPageSettings.Margins.Left * sngScale)
                 .PageSettings.Landscape = storedPageSettings.Landscape
                 .PageSettings.PaperSource = storedPageSettings.PaperSource
                 .PageSettings.PaperSize = storedPageSettings.PaperSize
@@ -251,6 +253,9 @@ Public Class frmPrint
             '初期化する
             mblnFirst = True
 
+            ' A preview leaves its own controller on PrintDocument1 (Mono), so the printer's is set
+            ' here.
+            PrintDocument1.PrintController = New StandardPrintController
             '印刷開始！
             PrintDocument1.Print()
         End If
@@ -545,6 +550,13 @@ Public Class frmPrint
         ' mintCurrentPage counts physical sheets over the whole job, and it is the value compared
         ' with FromPage and ToPage.
         mintCurrentPage += 1
+        ' Mono's printer graphics place text in points but lines in the page unit; drawing in
+        ' points scaled to hundredths of an inch puts both where they belong.
+        If mblnPrinter And Not Type.GetType("Mono.Runtime") Is Nothing Then
+            e.Graphics.PageUnit = GraphicsUnit.Point
+            e.Graphics.ResetTransform()
+            e.Graphics.ScaleTransform(0.72F, 0.72F)
+        End If
 
         Dim blnPrint As Boolean
 
@@ -615,6 +627,11 @@ Public Class frmPrint
         ' Rows are paged first and days second. Each day block is repeated on as many sheets as
         ' its rows need, and only then does mintPage move to the next block.
         For intI = mintStartRow To UBound(tblBunrui)
+            ' A row whose shifted bottom (msngKeisenY(intI + 2)) passes sngPageHeight goes to the
+            ' next sheet; the first row of a sheet always stays.
+            If intI > mintStartRow And (msngKeisenY(intI + 2) - sngBlockTopY + msngKeisenY(1)) > sngPageHeight Then
+                Exit For
+            End If
             Dim strWk() As String = Split(tblBunrui(intI).Path, vbTab)
             ' Day d's code is at Path index (d - 1) * 2. An empty code leaves the cell blank, and
             ' "999" draws an empty bracket pair instead of an item.
@@ -623,7 +640,9 @@ Public Class frmPrint
                 Else
                     If strWk((intJ - 1) * 2) = "999" Then
                         'ダミーの四角を書く
-                        msubEditItemDummy(e, intI + 1, intJ - intPrintStartDay + 1, sngBlockTopY)
+                        If blnPrint = True Then
+                            msubEditItemDummy(e, intI + 1, intJ - intPrintStartDay + 1, sngBlockTopY)
+                        End If
                     Else
                         '必ず該当するものはあるはず
                         Dim row As Cpath.パス項目マスタRow = mfrowGetItem(tblBunrui(intI).CD, strWk((intJ - 1) * 2))
@@ -637,12 +656,6 @@ Public Class frmPrint
             Next
             'ページ内に出力すべき最後の行をセット
             intEndRow = intI
-            ' This test compares the shifted top of row intI (msngKeisenY(intI + 1)) with
-            ' sngPageHeight. Row intI has already been drawn and stored in intEndRow by then, so
-            ' the row whose top passes the limit is still the last row on this sheet.
-            If (msngKeisenY(intI + 1) - sngBlockTopY + msngKeisenY(1)) > sngPageHeight Then
-                Exit For
-            End If
         Next
 
         If blnPrint = True Then
@@ -737,6 +750,13 @@ Public Class frmPrint
                     e.HasMorePages = False
                 End If
             End If
+        End If
+
+        ' A sheet before FromPage is laid out without drawing, and the next sheet is laid out on
+        ' the same page, so that no blank sheet goes to the printer.
+        If blnPrint = False And e.HasMorePages = True Then
+            PrintDocument1_PrintPage(sender, e)
+            Exit Sub
         End If
 
         If e.HasMorePages = False Then
@@ -1303,6 +1323,21 @@ Public Class frmPrint
 
 #End Region
 
+
+    ''' <summary>
+    ''' Mono's preview sheet is PaperSize as it stands, not turned for landscape, and Mono sends a
+    ''' landscape job to CUPS turned twice over; so under Mono a landscape page goes out as the
+    ''' turned paper, upright. The layout reads the same width and length either way.
+    ''' </summary>
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles PrintDocument1.BeginPrint
+        Dim pageSettings As PageSettings = PrintDocument1.DefaultPageSettings
+        If pageSettings.Landscape And Not Type.GetType("Mono.Runtime") Is Nothing Then
+            Dim turned As PageSettings = CType(pageSettings.Clone(), PageSettings)
+            turned.PaperSize = New PaperSize(pageSettings.PaperSize.PaperName, pageSettings.PaperSize.Height, pageSettings.PaperSize.Width)
+            turned.Landscape = False
+            PrintDocument1.DefaultPageSettings = turned
+        End If
+    End Sub
 
     Private Sub cmdEnd_Click(ByVal  sender As System.Object, ByVal  e As System.EventArgs) Handles cmdEnd.Click
         Me.Close()
