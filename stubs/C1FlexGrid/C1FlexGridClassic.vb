@@ -59,10 +59,6 @@ Namespace C1.Win.C1FlexGrid.Classic
         Private mLeftCol As Integer = 1
         Private mMouseRow, mMouseCol, downRow, downCol As Integer
         Private mMergeCells As MergeSettings
-        Private mBackColorFixed As Color = SystemColors.Control
-        Private mForeColorFixed As Color = SystemColors.ControlText
-        Private mGridColor As Color = SystemColors.ControlDark
-        Private mBackColorBkg As Color = SystemColors.AppWorkspace
         Private ReadOnly mTree As New GridTree()
 
         Public Sub New()
@@ -115,42 +111,11 @@ Namespace C1.Win.C1FlexGrid.Classic
 #End Region
 
 #Region "Painted colours and merging"
-        Public Property BackColorFixed As Color
-            Get
-                Return mBackColorFixed
-            End Get
-            Set(value As Color)
-                mBackColorFixed = value : Invalidate()
-            End Set
-        End Property
-
-        Public Property ForeColorFixed As Color
-            Get
-                Return mForeColorFixed
-            End Get
-            Set(value As Color)
-                mForeColorFixed = value : Invalidate()
-            End Set
-        End Property
-
-        Public Property GridColor As Color
-            Get
-                Return mGridColor
-            End Get
-            Set(value As Color)
-                mGridColor = value : Invalidate()
-            End Set
-        End Property
-
+        Public Property BackColorFixed As Color = SystemColors.Control
+        Public Property ForeColorFixed As Color = SystemColors.ControlText
+        Public Property GridColor As Color = SystemColors.ControlDark
         ''' <summary>Colour of the area right of and below the cells.</summary>
-        Public Property BackColorBkg As Color
-            Get
-                Return mBackColorBkg
-            End Get
-            Set(value As Color)
-                mBackColorBkg = value : Invalidate()
-            End Set
-        End Property
+        Public Property BackColorBkg As Color = SystemColors.AppWorkspace
 
         ''' <summary>Never: no merging. FixedOnly: only fixed cells merge. Otherwise any cell of a merge column.</summary>
         Public Property MergeCells As MergeSettings
@@ -168,9 +133,6 @@ Namespace C1.Win.C1FlexGrid.Classic
             Invalidate()
         End Sub
 
-        Public Function get_MergeCol(col As Integer) As Boolean
-            Return mergeCols.Contains(col)
-        End Function
 #End Region
 
 #Region "Shape and cell contents"
@@ -234,9 +196,9 @@ Namespace C1.Win.C1FlexGrid.Classic
             End Set
         End Property
 
-        ''' <summary>Column width in pixels; 0 hides the column, a negative value means the default width.</summary>
+        ''' <summary>Column width in pixels; 0 hides the column.</summary>
         Public Sub set_ColWidth(col As Integer, value As Integer)
-            columns(col).Width = If(value < 0, columns.DefaultWidth, value)
+            columns(col).Width = value
             Relayout()
         End Sub
 
@@ -563,7 +525,7 @@ Namespace C1.Win.C1FlexGrid.Classic
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             Dim g As Graphics = e.Graphics, area As Size = CellArea
-            g.Clear(mBackColorBkg)
+            g.Clear(BackColorBkg)
             Dim fw As Integer = FixedWidth(), fh As Integer = Math.Min(FixedRows, Rows) * RowHeight
             Dim bottom As Integer = BottomRow, right As Integer = RightCol
             PaintPane(g, 0, FixedRows - 1, 0, mFixedCols - 1, New Rectangle(0, 0, fw, fh))
@@ -596,18 +558,18 @@ Namespace C1.Win.C1FlexGrid.Classic
         Private Sub DrawCell(g As Graphics, r As Integer, c As Integer, rect As Rectangle, pane As Rectangle)
             Dim cell As Cell = cells(r)(c)
             Dim isFixed As Boolean = r < FixedRows OrElse c < mFixedCols
-            Dim back As Color = If(Not cell.Back.IsEmpty, cell.Back, If(isFixed, mBackColorFixed, BackColor))
+            Dim back As Color = If(Not cell.Back.IsEmpty, cell.Back, If(isFixed, BackColorFixed, BackColor))
             Using b As New SolidBrush(back)
                 g.FillRectangle(b, rect)
             End Using
-            Using p As New Pen(mGridColor)
+            Using p As New Pen(GridColor)
                 g.DrawLine(p, rect.Right - 1, rect.Top, rect.Right - 1, rect.Bottom - 1)
                 g.DrawLine(p, rect.Left, rect.Bottom - 1, rect.Right - 1, rect.Bottom - 1)
             End Using
             If String.IsNullOrEmpty(cell.Text) Then Return
             Dim shown As Rectangle = Rectangle.Intersect(rect, pane)
             Using sf As StringFormat = CellFormat(cell.Align = AlignmentSettings.flexAlignCenterCenter),
-                  fore As New SolidBrush(If(isFixed, mForeColorFixed, ForeColor))
+                  fore As New SolidBrush(If(isFixed, ForeColorFixed, ForeColor))
                 g.DrawString(cell.Text, Font, fore, New RectangleF(rect.X + Pad, shown.Y, rect.Width - 2 * Pad, shown.Height), sf)
             End Using
         End Sub
