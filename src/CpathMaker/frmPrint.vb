@@ -71,7 +71,12 @@ Public Class frmPrint
     ''' </summary>
     Private msngKeisenX() As Single
     Private msngKeisenY() As Single
+    ''' <summary>
+    ''' True under Mono, whose page setup dialog, printer graphics and preview differ from Windows'.
+    ''' </summary>
+    Private ReadOnly mblnMono As Boolean = Not Type.GetType("Mono.Runtime") Is Nothing
 #End Region
+
 #Region "クラス　プロシージャ"
     '******************************************************************
     '機能　：　プリント ダイアログの初期値の設定
@@ -150,7 +155,7 @@ Public Class frmPrint
                 ' handed over as 254. Mono's dialog converts the units itself, so there they go as
                 ' stored.
                 .Document = doc
-                Dim sngScale As Single = CSng(IIf(Type.GetType("Mono.Runtime") Is Nothing, 2.54, 1))
+                Dim sngScale As Single = CSng(IIf(mblnMono, 1, 2.54))
 
                 'mm->1/100インチ
                 .PageSettings.Margins.Bottom = CInt(storedPageSettings.Margins.Bottom * sngScale)
@@ -552,7 +557,7 @@ Public Class frmPrint
         mintCurrentPage += 1
         ' Mono's printer graphics place text in points but lines in the page unit; drawing in
         ' points scaled to hundredths of an inch puts both where they belong.
-        If mblnPrinter And Not Type.GetType("Mono.Runtime") Is Nothing Then
+        If mblnPrinter And mblnMono Then
             e.Graphics.PageUnit = GraphicsUnit.Point
             e.Graphics.ResetTransform()
             e.Graphics.ScaleTransform(0.72F, 0.72F)
@@ -1331,7 +1336,7 @@ Public Class frmPrint
     ''' </summary>
     Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles PrintDocument1.BeginPrint
         Dim pageSettings As PageSettings = PrintDocument1.DefaultPageSettings
-        If pageSettings.Landscape And Not Type.GetType("Mono.Runtime") Is Nothing Then
+        If pageSettings.Landscape And mblnMono Then
             Dim turned As PageSettings = CType(pageSettings.Clone(), PageSettings)
             turned.PaperSize = New PaperSize(pageSettings.PaperSize.PaperName, pageSettings.PaperSize.Height, pageSettings.PaperSize.Width)
             turned.Landscape = False
