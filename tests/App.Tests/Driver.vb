@@ -14,9 +14,15 @@ Friend Module Driver
         Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".xml")
         IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Cpath.xml"), strFile)
         XML_FILE_NAME = strFile
-        gmyDB = New Cpath
-        gmyDB.ReadXml(strFile)
+        gmyDB = DataFile()
         Return strFile
+    End Function
+
+    ''' <summary>The data file as a fresh start reads it.</summary>
+    Friend Function DataFile() As Cpath
+        Dim db As New Cpath
+        db.ReadXml(XML_FILE_NAME)
+        Return db
     End Function
 
     ''' <summary>

@@ -18,13 +18,6 @@ Public Class EditorTests
         Return lvw.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToArray()
     End Function
 
-    ''' <summary>The data file as a fresh start reads it.</summary>
-    Private Function Saved() As Cpath
-        Dim db As New Cpath
-        db.ReadXml(XML_FILE_NAME)
-        Return db
-    End Function
-
     <Fact>
     Public Sub Bunrui_AddedCategoryIsListedSavedAndChosenForABlock()
         Dim frm As frmEntPath = StartEditor()
@@ -42,7 +35,7 @@ Public Class EditorTests
                         f.Close()
                     End Sub)
         Assert.Equal({"B3", "検査"}, {frm.vsfGld.get_TextMatrix(2, 0), frm.vsfGld.get_TextMatrix(2, 1)})
-        Assert.Equal(3, Saved().パス分類名マスタ.Rows.Count)
+        Assert.Equal(3, DataFile().パス分類名マスタ.Rows.Count)
         frm.Dispose()
     End Sub
 
@@ -70,7 +63,7 @@ Public Class EditorTests
                         f.Close()
                     End Sub)
         Assert.Equal("血圧[   ]mmHg", frm.vsfGld.get_TextMatrix(1, 3))
-        Assert.Equal("B2", Saved().パス項目マスタ.Select("[パス項目コード] = 'J2'")(0)("パス分類コード"))
+        Assert.Equal("B2", DataFile().パス項目マスタ.Select("[パス項目コード] = 'J2'")(0)("パス分類コード"))
         frm.Dispose()
     End Sub
 
@@ -96,7 +89,7 @@ Public Class EditorTests
                     End Sub)
         Assert.Equal(12, frm.vsfGld.Cols)
         Assert.Equal("5日目", frm.vsfGld.get_TextMatrix(0, 11))
-        Assert.Equal("02", Saved().疾病マスタ.Select("[疾病コード] = 'D04'")(0)("診療科目コード"))
+        Assert.Equal("02", DataFile().疾病マスタ.Select("[疾病コード] = 'D04'")(0)("診療科目コード"))
         frm.Dispose()
     End Sub
 
@@ -109,7 +102,7 @@ Public Class EditorTests
         CType(cm.Current, DataRowView)("項目タイプ名称") = "チェック"
         cm.EndCurrentEdit()
         frm.Close()
-        Assert.Equal("チェック", Saved().項目タイプマスタ.Select("[項目タイプ] = 1")(0)("項目タイプ名称"))
+        Assert.Equal("チェック", DataFile().項目タイプマスタ.Select("[項目タイプ] = 1")(0)("項目タイプ名称"))
     End Sub
 
 End Class

@@ -85,15 +85,13 @@ Public Class PathFileTests
     Public Sub Save_KeepsOneRowPerDiseaseInTheDataFile_AndSaveAsResizesToTheOtherDisease()
         Dim frm As frmEntPath = SavedPath()
         frm.mnuSave.PerformClick()
-        Dim db As New Cpath
-        db.ReadXml(XML_FILE_NAME)
+        Dim db As Cpath = DataFile()
         Assert.Equal(1, db.疾病別クリニカルパス.Rows.Count)
         Assert.Equal(String.Join(vbCr, Grid(frm)), Paths(db)(0).内容)
         WithDialogs(Sub() frm.mnuSaveAs.PerformClick(), ChooseShippei(1, 0))
         Assert.Equal(26, frm.vsfGld.Cols)
         Assert.Equal("12日目", frm.vsfGld.get_TextMatrix(0, 25))
-        db = New Cpath
-        db.ReadXml(XML_FILE_NAME)
+        db = DataFile()
         Assert.Equal({"D01", "D03"}, Paths(db).Select(Function(r) r.疾病コード).ToArray())
         Assert.StartsWith(vbTab & vbTab & vbTab & "1日目", Paths(db)(1).内容)
         frm.Dispose()
@@ -105,8 +103,7 @@ Public Class PathFileTests
         Dim saved() As String = Grid(frm)
         frm.Dispose()
         ' A fresh start reads the data file.
-        gmyDB = New Cpath
-        gmyDB.ReadXml(XML_FILE_NAME)
+        gmyDB = DataFile()
         frm = CType(mfrmFirst(New String() {"App.exe"}), frmEntPath)
         frm.Show()
         WithDialogs(Sub() frm.mnuOpen.PerformClick(),
@@ -135,8 +132,7 @@ Public Class PathFileTests
         frm.ClientSize = New Size(640, 400)
         WithDialogs(Sub() frm.Close(), Answer("確認", DialogResult.Yes))
         Assert.False(frm.Visible)
-        Dim db As New Cpath
-        db.ReadXml(XML_FILE_NAME)
+        Dim db As Cpath = DataFile()
         Assert.Contains(vbCr & "B1" & vbTab & "観察", Paths(db)(0).内容)
         Dim frmNext As Form = mfrmFirst(New String() {"App.exe"})
         Assert.Equal(New Point(30, 40), frmNext.Location)

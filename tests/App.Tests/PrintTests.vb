@@ -301,8 +301,7 @@ Public Class PrintTests
         Assert.Equal(New Object() {False, margins.Left, 5, 10.0F, 2}, kept())
         ' Closing the editor writes the data file; the program then starts again on it.
         frm.Close()
-        gmyDB = New Cpath
-        gmyDB.ReadXml(XML_FILE_NAME)
+        gmyDB = DataFile()
         frm = OpenPath()
         Dim y0() As Single = Nothing
         OnPrintForm(frm, Sub(p)
