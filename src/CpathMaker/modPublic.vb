@@ -62,10 +62,13 @@ Friend Module modPublic
         objEntPathForm = New a.frmEntPath
         regkey = Registry.CurrentUser.OpenSubKey(REG_KEY)
         If Not regkey Is Nothing AndAlso Not regkey.GetValue("LEFT") Is Nothing Then
-            myPos = New Point(CInt(regkey.GetValue("LEFT")), CInt(regkey.GetValue("TOP")))
-            mySize = New Size(CInt(regkey.GetValue("WIDTH")), CInt(regkey.GetValue("HEIGHT")))
-            objEntPathForm.Location = myPos
-            objEntPathForm.ClientSize = mySize
+            Dim objPos As New Point(CInt(regkey.GetValue("LEFT")), CInt(regkey.GetValue("TOP")))
+            Dim objSize As New Size(CInt(regkey.GetValue("WIDTH")), CInt(regkey.GetValue("HEIGHT")))
+            ' Applied once loaded: the form's auto-scaling would scale a size set before.
+            AddHandler objEntPathForm.Load, Sub()
+                                                objEntPathForm.Location = objPos
+                                                objEntPathForm.ClientSize = objSize
+                                            End Sub
         End If
         Return objEntPathForm
     End Function

@@ -135,6 +135,7 @@ Public Class PathFileTests
         Dim db As Cpath = DataFile()
         Assert.Contains(vbCr & "B1" & vbTab & "観察", Paths(db)(0).内容)
         Dim frmNext As Form = mfrmFirst(New String() {"App.exe"})
+        frmNext.Show()
         Assert.Equal(New Point(30, 40), frmNext.Location)
         Assert.Equal(New Size(640, 400), frmNext.ClientSize)
         frmNext.Dispose()
