@@ -1181,6 +1181,7 @@ Public Class frmPrint
         Dim region(2) As Region
         region = e.Graphics.MeasureCharacterRanges(pstrString, pfnt, pRect, pfmt)
         Dim rectau As RectangleF = region(0).GetBounds(e.Graphics)
+        region(0).Dispose()
 
 
 
@@ -1416,10 +1417,11 @@ Public Class frmPrint
     End Sub
 
     ''' <summary>
-    ''' Text is read here so that typed digits update mintXn before the control commits Value.
+    ''' Text is read here so that typed digits update mintXn before the control commits Value. Text
+    ''' that is no number yet, such as an emptied box, leaves mintXn as it was.
     ''' </summary>
     Private Sub numUpNissu_TextChanged(ByVal  sender As System.Object, ByVal  e As System.EventArgs) Handles numUpNissu.TextChanged
-        mintXn = CType(numUpNissu.Text, Integer)
+        If IsNumeric(numUpNissu.Text) Then mintXn = CType(numUpNissu.Text, Integer)
     End Sub
 #Region "印刷関連情報のDB更新"
     ''' <summary>

@@ -46,7 +46,8 @@ Friend Class frmEntPath
     End Sub
 
     ''' <summary>
-    ''' The clip is cleared and the changed flag reset even if the dialog is cancelled.
+    ''' The clip is cleared even if the dialog is cancelled; the changed flag is reset only for a new
+    ''' path.
     ''' </summary>
     Private Sub mnuNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNew.Click
         Dim j As Integer
@@ -73,6 +74,7 @@ Friend Class frmEntPath
             mnuSaveAs.Enabled = True
             mnuPrint.Enabled = True
             Me.ContextMenu = ContextMenu1
+            mblnUpdate = False
         End If
         objSelectShippeiForm.Dispose()
 
@@ -80,7 +82,6 @@ Friend Class frmEntPath
         mClip.ClipBunrui = ""
         mClip.ClipCode = ""
         mClip.ClipText = ""
-        mblnUpdate = False
 
         ' The designer enables header-click sorting. Day columns are excluded from sorting,
         ' because sorting rows would break up category blocks.
@@ -739,7 +740,7 @@ FUNC_END:
 
     ''' <summary>
     ''' Copies one day (code and text columns) for rows 1..Rows-1 as tab-joined strings. This gives
-    ''' Rows-1 entries.
+    ''' Rows-1 entries. Inserting or deleting rows drops the copy.
     ''' </summary>
     Private Sub mnuCopyDay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCopyDay.Click
 
@@ -770,8 +771,8 @@ FUNC_END:
         strCodeDay = Split(mClip.ClipCode, Chr(9))
         strTextDay = Split(mClip.ClipText, Chr(9))
         mblnUpdate = True
-        ' This expects at least Rows-1 clip entries, so the row count must not have grown since
-        ' the day was copied.
+        ' This expects Rows-1 clip entries. Row inserts and deletes drop the clip, so the row count
+        ' is the one the day was copied from.
         For i = 1 To vsfGld.Rows - 1
             vsfGld.set_TextMatrix(i, mintCol - 1, strCodeDay(i - 1))
             vsfGld.set_TextMatrix(i, mintCol, strTextDay(i - 1))
@@ -913,6 +914,7 @@ FUNC_END:
         regkey.SetValue("TOP", myPos.Y)
         regkey.SetValue("WIDTH", mySize.Width)
         regkey.SetValue("HEIGHT", mySize.Height)
+        regkey.Close()
 
         gblnEntPathLoad = False
         gfrmEntPath = Nothing
@@ -1020,6 +1022,14 @@ FUNC_END:
         vsfGld.MergeCells = C1.Win.C1FlexGrid.Classic.MergeSettings.flexMergeFixedOnly
         vsfGld.AutoSizeCols(2, vsfGld.Cols - 1, 0)
 
+        ' The next placeholder added follows the highest "<n>" of the stored path.
+        mintMaxBunruiSu = 0
+        For i = 1 To vsfGld.Rows - 1
+            If vsfGld.get_TextMatrix(i, CM_col分類コード) Like "<*>" Then
+                mintMaxBunruiSu = Math.Max(mintMaxBunruiSu, CInt(Val(Mid(vsfGld.get_TextMatrix(i, CM_col分類コード), 2))))
+            End If
+        Next i
+
         ' セル幅0のコードはオートサイズメソッドの後
         For i = 0 To vsfGld.Cols - 1 Step 2
             vsfGld.set_ColWidth(i, 0)
@@ -1092,6 +1102,7 @@ FUNC_END:
         msubRecoverColor()
         mintCol = -1
         mintRow = -1
+        mblnColSelect = False
         mClip.ClipType = ""
         mClip.ClipBunrui = ""
         mClip.ClipCode = ""
@@ -1238,7 +1249,7 @@ FUNC_END:
             If MouseCol > 0 And MouseCol <= .RightCol Then
                 If MouseRow > 0 Then
                     ' セルが選択されている
-                    If MouseRow <= (.BottomRow - 1) Then
+                    If MouseRow <= .BottomRow Then
 
                         ' A click on a data cell cancels column mode, so the Edit menu stops
                         ' offering day copy and paste.
@@ -1495,8 +1506,8 @@ FUNC_END:
     End Sub
 
     ''' <summary>
-    ''' Writes the clip into the same column of the target block, entry i-intStartRow per row. The
-    ''' target block must not have more rows than the copied one. Extra clip entries are ignored.
+    ''' Writes the clip into the same column of the target block, entry i-intStartRow per row. Extra
+    ''' clip entries are ignored, and target rows past the clip are left as they are.
     ''' </summary>
     Private Sub mnuPasteBlock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPasteBlock.Click
 
@@ -1512,7 +1523,7 @@ FUNC_END:
         strCodeBlock = Split(mClip.ClipCode, Chr(9))
         strTextBlock = Split(mClip.ClipText, Chr(9))
         mblnUpdate = True
-        For i = intStartRow To intEndRow
+        For i = intStartRow To Math.Min(intEndRow, intStartRow + UBound(strCodeBlock))
             vsfGld.set_TextMatrix(i, mintCol - 1, strCodeBlock(i - intStartRow))
             vsfGld.set_TextMatrix(i, mintCol, strTextBlock(i - intStartRow))
         Next i
@@ -1567,6 +1578,8 @@ FUNC_END:
             vsfGld.AddItem(strText & Chr(9) & strText, mintRow)
             vsfGld.AddItem(strText & Chr(9) & strText, mintRow)
         End If
+        ' A copied day no longer matches the moved rows, so it is dropped.
+        If mClip.ClipType = "D" Then mClip.ClipType = ""
 
         mintCol = -1
         mintRow = -1
@@ -1619,6 +1632,7 @@ FUNC_END:
         ' above, so its own content is kept only if it was empty.
         If vsfGld.get_TextMatrix(intEndRow - 1, mintCol) <> "" Then
             Call msubInsertRow(intEndRow)
+            If mClip.ClipType = "D" Then mClip.ClipType = ""
         End If
         For i = intEndRow - 1 To mintRow Step -1
             vsfGld.set_TextMatrix(i + 1, mintCol, vsfGld.get_TextMatrix(i, mintCol))

@@ -60,6 +60,8 @@ Public Class frmSelectBunrui
         objfrm.ShowDialog()
         objfrm.Dispose()
         Call msubSetListBox()
+        ' The refilled list has no selection, so OK waits for a row click.
+        Me.cmdOK.Enabled = False
 
     End Sub
 

@@ -140,6 +140,7 @@ Public Class frmSelectItem
         frm.ShowDialog()
         ' Refills so that items added or changed in the editor show up.
         msubFillListView(lstKana.SelectedIndex)
+        cmdOK.Enabled = False
         frm.Dispose()
     End Sub
 

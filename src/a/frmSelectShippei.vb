@@ -61,7 +61,8 @@ Public Class frmSelectShippei
 
         For i = 0 To drvSortView.Length - 1
             dr = CType(drvSortView(i).Row, Cpath.診療科目Row)
-            If mfblnCheckDataUmu(dr.診療科目コード, "") = True Then
+            ' Load runs again when the disease editor closes, so a listed department is not added twice.
+            If mfblnCheckDataUmu(dr.診療科目コード, "") = True And Not Me.cboKamokuCD.Items.Contains(dr.診療科目コード) Then
                 Me.cboKamoku.Items.Add(dr.診療科目名称)
                 Me.cboKamokuCD.Items.Add(dr.診療科目コード)
             End If

@@ -25,8 +25,11 @@ Public Class EditorTests
         WithDialogs(Sub() ClickCell(frm.vsfGld, 1, 1, True),
                     Sub(f As Form)
                         Dim sel As frmSelectBunrui = CType(f, frmSelectBunrui)
+                        ClickItem(sel.lvwTable, 0)
                         sel.cmdUpdate.PerformClick()
                         Assert.Equal({"B1|観察", "B2|処置", "B3|検査"}, Texts(sel.lvwTable))
+                        ' The list is filled anew, so OK waits for a row again.
+                        Assert.False(sel.cmdOK.Enabled)
                         ClickItem(sel.lvwTable, 2)
                         sel.cmdOK.PerformClick()
                     End Sub,
@@ -77,6 +80,7 @@ Public Class EditorTests
                         sel.cboKamoku.SelectedIndex = 1
                         sel.cmdUpdate.PerformClick()
                         Assert.Equal({"D03|骨折|12", "D04|虫垂炎|5"}, Texts(sel.lvwTable))
+                        Assert.Equal(3, sel.cboKamoku.Items.Count)
                         Assert.False(sel.cmdOK.Enabled)
                         ClickItem(sel.lvwTable, 1)
                         sel.cmdOK.PerformClick()

@@ -118,6 +118,11 @@ Public Class PathFileTests
         Assert.Equal(saved, Grid(frm))
         Assert.Equal("肺炎", frm.lblShippei.Text)
         Assert.True(frm.mnuPrint.Enabled)
+        ' A category inserted next takes a number after the stored placeholders "<2>" to "<8>".
+        ChooseBunrui(frm, 3, "B2")
+        ClickCell(frm.vsfGld, 3, 1)
+        frm.mnuInsert.PerformClick()
+        Assert.Equal({"B1", "B1", "<9>", "<9>", "B2"}, Codes(frm).Take(5).ToArray())
         frm.Dispose()
     End Sub
 
@@ -126,6 +131,8 @@ Public Class PathFileTests
         Dim frm As frmEntPath = StartEditor()
         NewPath(frm)
         ChooseBunrui(frm, 1, "B1")
+        ' A new path given up keeps the changes of this one.
+        WithDialogs(Sub() frm.mnuNew.PerformClick(), Sub(f As Form) CType(f, frmSelectShippei).cmdNG.PerformClick())
         WithDialogs(Sub() frm.Close(), Answer("確認", DialogResult.Cancel))
         Assert.True(frm.Visible)
         frm.Location = New Point(30, 40)
@@ -223,6 +230,20 @@ Public Class PathEditTests
         ClickCell(frm.vsfGld, 5, 9)
         frm.mnuPasteBlock.PerformClick()
         Assert.Equal({"", "", "", "(　)点滴", ""}, DayTexts(frm, 4).Take(5).ToArray())
+        ' After a row is inserted in the copied block, the clip fills the block's first rows and leaves the last.
+        ClickCell(frm.vsfGld, 4, 3)
+        frm.mnuInsert.PerformClick()
+        ClickCell(frm.vsfGld, 4, 9)
+        frm.mnuPasteBlock.PerformClick()
+        Assert.Equal({"(　)点滴", "", ""}, DayTexts(frm, 4).Skip(3).Take(3).ToArray())
+        ' A row inserted after a day is copied moves the rows under it, so the day is no longer offered.
+        ClickCell(frm.vsfGld, 0, 3)
+        frm.mnuCopyDay.PerformClick()
+        ClickCell(frm.vsfGld, 2, 3)
+        frm.mnuInsert.PerformClick()
+        ClickCell(frm.vsfGld, 0, 9)
+        frm.mnuEdit.PerformSelect()
+        Assert.False(frm.mnuPasteDay.Enabled)
         frm.Dispose()
     End Sub
 
@@ -289,6 +310,10 @@ Public Class PathEditTests
         Invoke(frm, "ContextMenu1_Popup", frm.ContextMenu1, EventArgs.Empty)
         Assert.Equal(frm.mnuEdit.MenuItems.Cast(Of MenuItem)().Select(Function(m) m.Text & m.Visible & m.Enabled),
                      frm.ContextMenu1.MenuItems.Cast(Of MenuItem)().Select(Function(m) m.Text & m.Visible & m.Enabled))
+        ' The File menu drops the day chosen, and with it day copy.
+        frm.fileMenu.PerformSelect()
+        menus()
+        Assert.False(frm.mnuCopyDay.Enabled)
         frm.Dispose()
     End Sub
 

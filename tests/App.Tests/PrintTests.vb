@@ -272,6 +272,8 @@ Public Class PrintTests
                              p.cmdPageSetUp.PerformClick()
                              p.cmdFont.PerformClick()
                              p.cmbLineInterval.SelectedIndex = 2
+                             ' The digits deleted while a new number is typed.
+                             p.numUpNissu.Text = ""
                              p.numUpNissu.Value = 5
                              p.cmdPreview.PerformClick()
                              ' Untouched margins stay as they were; the left one is new.
