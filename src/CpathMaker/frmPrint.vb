@@ -198,9 +198,8 @@ Public Class frmPrint
     '戻り値：　なし
     '******************************************************************
     Private Sub cmdPrint_Click(ByVal  sender As System.Object, ByVal  e As System.EventArgs) Handles cmdPrint.Click
-        ' blnPrinterExist is always True, so comparing against it means "the saved printer is
-        ' still installed". Only then does storedPrinterSettings go to the dialog.
-        Dim blnPrinterExist As Boolean = True
+        ' Only while the saved printer is still installed does storedPrinterSettings go to the
+        ' dialog.
         Dim blnPrinterExistBefore As Boolean = False
         Dim buf As String
         For Each buf In Drawing.Printing.PrinterSettings.InstalledPrinters
@@ -225,12 +224,12 @@ Public Class frmPrint
         If storedPrinterSettings Is Nothing Then
             storedPrinterSettings = New PrinterSettings
             '
-            If blnPrinterExistBefore = blnPrinterExist Then
+            If blnPrinterExistBefore Then
                 PrintDocument1.PrinterSettings = storedPrinterSettings
             End If
 
         End If
-        If blnPrinterExistBefore = blnPrinterExist Then
+        If blnPrinterExistBefore Then
             PrintDialog1.PrinterSettings = storedPrinterSettings
         End If
         With PrintDialog1.PrinterSettings
@@ -418,11 +417,10 @@ Public Class frmPrint
         Dim sizeSecondStr As RectangleF 'Sizef型(幅高さを扱っている）
         Dim strtmp1 As String
         Dim format As New StringFormat
-        Dim pbrushDraw As New SolidBrush(Color.Black)
         Dim fontNormal As New Font(mFont.FontFamily.Name, mFont.Size, FontStyle.Regular)
         Try
 
-            sizeSecondStr.Width = mSngKeisenX(2) - mSngKeisenX(1)
+            sizeSecondStr.Width = msngKeisenX(2) - msngKeisenX(1)
             sizeSecondStr.Height = 500
 
             '項目タイプによる表示判定
@@ -436,7 +434,7 @@ Public Class frmPrint
                     End With
                     sizeSecondStr = mfGetRectText(e, strtmp1, fontNormal, sizeSecondStr, format)
                     '印字幅を計算する
-                    sizeSecondStr.Width = mSngKeisenX(2) - mSngKeisenX(1) - sizeSecondStr.Width
+                    sizeSecondStr.Width = msngKeisenX(2) - msngKeisenX(1) - sizeSecondStr.Width
                     sizeSecondStr.Height = 500
                     strtmp1 = pRow.パス項目名
                     With format
@@ -444,7 +442,7 @@ Public Class frmPrint
                         .Alignment = StringAlignment.Near
                     End With
                     sizeStr = mfGetRectText(e, strtmp1, fontNormal, sizeSecondStr, format)
-                    sizeDest.Width = mSngKeisenX(2) - mSngKeisenX(1)
+                    sizeDest.Width = msngKeisenX(2) - msngKeisenX(1)
                     sizeDest.Height = sizeStr.Height
                 Case 2  ' 測定値
                     Dim sizeUnit As RectangleF 'パス項目名・所見の表示に必要なサイズ
@@ -463,7 +461,7 @@ Public Class frmPrint
                     sizeUnit = mfGetRectText(e, strtmp1, fontNormal, sizeSecondStr, format)
 
                     '項目名の表示幅を計算する
-                    sizeSecondStr.Width = (mSngKeisenX(2) - mSngKeisenX(1)) / 3
+                    sizeSecondStr.Width = (msngKeisenX(2) - msngKeisenX(1)) / 3
                     sizeSecondStr.Height = 500
 
                     '実印字文字列（必要な印字幅を計算するための文字列）
@@ -473,7 +471,7 @@ Public Class frmPrint
                         .Alignment = StringAlignment.Near
                     End With
                     sizeShoken = mfGetRectText(e, strtmp1, fontNormal, sizeSecondStr, format)
-                    sizeDest.Width = mSngKeisenX(2) - mSngKeisenX(1)
+                    sizeDest.Width = msngKeisenX(2) - msngKeisenX(1)
                     If sizeShoken.Height > sizeUnit.Height Then
                         sizeDest.Height = sizeShoken.Height
                     Else
@@ -491,7 +489,7 @@ Public Class frmPrint
                     sizeUnitShoken = mfGetRectText(e, strtmp1, fontNormal, sizeSecondStr, format)
 
                     '項目名の表示幅を計算する
-                    sizeSecondStr.Width = mSngKeisenX(2) - mSngKeisenX(1) - sizeUnitShoken.Width
+                    sizeSecondStr.Width = msngKeisenX(2) - msngKeisenX(1) - sizeUnitShoken.Width
                     sizeSecondStr.Height = 500
 
                     '実印字文字列（必要な印字幅を計算するための文字列）
@@ -526,7 +524,6 @@ Public Class frmPrint
             MessageBox.Show(strMsg, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         fontNormal.Dispose()
-        pbrushDraw.Dispose()
         Return sizeDest
     End Function
     '******************************************************************
@@ -539,11 +536,10 @@ Public Class frmPrint
     Private Sub PrintDocument1_PrintPage(ByVal  sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 
         Dim intI As Integer
-        Dim blnTrue As Boolean = True
         ' Layout state and the grid are built once per job, on the first page event, from the page
         ' settings in effect at that moment. mblnFirst is set back to True when the job ends, so
         ' each print or preview starts again from sheet 1.
-        If mblnFirst = blnTrue Then
+        If mblnFirst Then
             '初期化
             mintPage = 1
             mintStartRow = 0
@@ -601,7 +597,7 @@ Public Class frmPrint
 
         '開始日と終了日が分かっている状況において
         'この関数の基本実現項目が罫線情報を格納している
-        'メンバ変数(mSngKeisenX(),mSngKeisenY))の情報
+        'メンバ変数(msngKeisenX(),msngKeisenY))の情報
         'を使って罫線その他を表示する
         If blnPrint = True Then
             '常に頭の情報（日にち情報、分類・名称、パス項目名はいずれも出力）
@@ -616,8 +612,6 @@ Public Class frmPrint
         ' at 130.
         Dim sngBlockTopY As Single = msngKeisenY(mintStartRow + 1) 'ページ先頭ブロックのY座標
         Dim intEndRow As Integer '現ページに表示する最後の行
-
-        Dim sngShiftY As Single 'Y座標のシフト量
 
         Dim sngPageHeight As Single
 
@@ -689,7 +683,7 @@ Public Class frmPrint
 
             Next
             '横罫線の表示（分類ごとに罫線を引くため）'その座標を保持するための変数　　　
-            Dim sngYPoint As Integer
+            Dim intBunruiEnd As Integer
             Dim strBunrui As String '分類コード
             Dim strBunruiName As String '分類名称
             Dim intBunruiStart As Integer '分類名称を表示する縦罫線の座標
@@ -705,13 +699,13 @@ Public Class frmPrint
                 Select Case intI
                     Case intEndRow + 1
                         pen.Width = 2
-                        sngYPoint = intI
-                        msubEditBunrui(e, strBunruiName, intBunruiStart, sngYPoint, sngBlockTopY)
+                        intBunruiEnd = intI
+                        msubEditBunrui(e, strBunruiName, intBunruiStart, intBunruiEnd, sngBlockTopY)
                     Case Else
                         If tblBunrui(intI).CD <> strBunrui Then
                             pen.Width = 1
-                            sngYPoint = intI
-                            msubEditBunrui(e, strBunruiName, intBunruiStart, sngYPoint, sngBlockTopY)
+                            intBunruiEnd = intI
+                            msubEditBunrui(e, strBunruiName, intBunruiStart, intBunruiEnd, sngBlockTopY)
                             strBunrui = tblBunrui(intI).CD
                             strBunruiName = tblBunrui(intI).Name
                             intBunruiStart = intI
@@ -749,7 +743,7 @@ Public Class frmPrint
             e.HasMorePages = True
         End If
         ' With a printer page range, the job stops at ToPage even if layout remains.
-        If mblnPrinter = blnTrue Then
+        If mblnPrinter Then
             If PrintDialog1.PrinterSettings.PrintRange <> PrintRange.AllPages Then
                 If mintCurrentPage = CInt(PrintDialog1.PrinterSettings.ToPage) Then
                     e.HasMorePages = False
@@ -1166,20 +1160,9 @@ Public Class frmPrint
         Dim CharacterRange(0) As CharacterRange
         CharacterRange(0) = New CharacterRange(0, pstrString.Length)
 
-        Dim sngPageLeftMargin As Single '50
-        Dim sngPageRightMargin As Single '50
-        Dim sngPageTopMargin As Single '200
-        Dim sngPageBottomMargin As Single '200
-
-        sngPageLeftMargin = 50
-        sngPageRightMargin = 50
-        sngPageTopMargin = 200
-        sngPageBottomMargin = 200
-
         pfmt.SetMeasurableCharacterRanges(CharacterRange)
 
-        Dim region(2) As Region
-        region = e.Graphics.MeasureCharacterRanges(pstrString, pfnt, pRect, pfmt)
+        Dim region() As Region = e.Graphics.MeasureCharacterRanges(pstrString, pfnt, pRect, pfmt)
         Dim rectau As RectangleF = region(0).GetBounds(e.Graphics)
         region(0).Dispose()
 
@@ -1198,10 +1181,9 @@ Public Class frmPrint
     ''' </summary>
     Private Sub frmPrint_Activated(ByVal  sender As System.Object, ByVal  e As System.EventArgs) Handles MyBase.Activated
         'あとは呼び出し元から渡された病名、名称などの情報を用いて画面を動的に生成する
-        Dim blnFirst As Boolean = True
-        Static blnWindowState As Boolean = True '最初に呼ばれた場合の識別に用いられる
+        Static blnFirstCall As Boolean = True '最初に呼ばれた場合の識別に用いられる
 
-        If blnWindowState = blnFirst Then
+        If blnFirstCall Then
             '病名
             lblShippei.Text = mstrByoumei
             '日数
@@ -1212,21 +1194,21 @@ Public Class frmPrint
             ' Minimum..Maximum throws; saved days per page must therefore lie in 1..mintNissu.
             ' Defaults from cmdStandard_Click are applied first and msubSetRestoredData then
             ' overrides them, so defaults stay only where nothing was saved.
-            numUpNissu.Maximum = CType(mintNissu, Decimal)
+            numUpNissu.Maximum = mintNissu
             'オープン時には常に既定値をセットする
             Call cmdStandard_Click(Nothing, Nothing)
             '最後に保存された設定を取得する
             msubSetRestoredData()
             'ページ内にN日
-            numUpNissu.Value = CType(mintXn, Decimal)
+            numUpNissu.Value = mintXn
             PrintDocument1.DefaultPageSettings = storedPageSettings
             '行間指定
             cmbLineInterval.SelectedIndex = mintGyokan
             'フォント選択
             lblFont.Text = mFont.Name & " " & mFont.Size.ToString & "P"
-            numUpNissu.Value = CType(mintXn, Decimal)
+            numUpNissu.Value = mintXn
 
-            blnWindowState = False
+            blnFirstCall = False
         End If
 
     End Sub
@@ -1244,7 +1226,6 @@ Public Class frmPrint
         ' vbTab.
         Dim intI As Integer, intJ As Integer, intK As Integer
         '分類内容のテーブルを作る
-        Dim blnHaveData As Boolean = True
 
         Dim tblview As DataView
         tblview = gmyDB.疾病別クリニカルパス.DefaultView
@@ -1264,9 +1245,7 @@ Public Class frmPrint
             Else
                 MessageBox.Show("パス情報は未登録です" & System.Environment.NewLine & _
                 "処理を中断します", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                ' Return Nothing in a Boolean function gives False, which both callers treat as
-                ' "stop".
-                Return Nothing
+                Return False
             End If
         End With
 
@@ -1309,11 +1288,10 @@ Public Class frmPrint
                         strWk3(intK - 2) = strWk2(intK)
                         If strWk2(intK) <> "" Then blnFilled = True
                     Next
-                    ' blnHaveData is always True, so a row is kept when any of its day fields is
-                    ' non-empty or it is one of the first two rows of its category. Example: a
-                    ' category has four rows and rows 3 and 4 are empty; rows 1 and 2 are kept and
-                    ' rows 3 and 4 are dropped.
-                    If blnFilled = blnHaveData Or intK2 <= 2 Then
+                    ' A row is kept when any of its day fields is non-empty or it is one of the
+                    ' first two rows of its category. Example: a category has four rows and rows 3
+                    ' and 4 are empty; rows 1 and 2 are kept and rows 3 and 4 are dropped.
+                    If blnFilled Or intK2 <= 2 Then
                         intBunrui += 1
                         tblBunrui(intBunrui).Path = Join(strWk3, vbTab)
                         tblBunrui(intBunrui).CD = strWk2(0)
@@ -1364,7 +1342,7 @@ Public Class frmPrint
         Else
             mintXn = mintNissu
         End If
-        numUpNissu.Value = CType(mintXn, Decimal)
+        numUpNissu.Value = mintXn
         '文字の大きさ
         mFont = New Font("ＭＳ Ｐ明朝", 8, FontStyle.Regular)
         '行間
@@ -1375,7 +1353,7 @@ Public Class frmPrint
         ' handler is what sets msngGyokan.
         cmbLineInterval.SelectedIndex = mintGyokan
         lblFont.Text = mFont.Name & " " & mFont.Size.ToString & "P"
-        numUpNissu.Value = CType(mintXn, Decimal)
+        numUpNissu.Value = mintXn
     End Sub
 
     Private Sub cmdFont_Click(ByVal  sender As System.Object, ByVal  e As System.EventArgs) Handles cmdFont.Click
@@ -1529,13 +1507,13 @@ Public Class frmPrint
                 Dim pRow As Cpath.印字条件Row = CType(dv(0).Row, Cpath.印字条件Row)
                 Try
                     ' The paper size is rebuilt from the saved name, width and height.
-                    storedPageSettings.PaperSize = New PaperSize(pRow.ページサイズ, CType(pRow.用紙W, Int32), CType(pRow.用紙H, Int32))
+                    storedPageSettings.PaperSize = New PaperSize(pRow.ページサイズ, pRow.用紙W, pRow.用紙H)
                     storedPageSettings.Landscape = pRow.用紙の向き
-                    storedPageSettings.Margins.Top = CInt(pRow.余白上)
-                    storedPageSettings.Margins.Bottom = CInt(pRow.余白下)
-                    storedPageSettings.Margins.Right = CInt(pRow.余白右)
-                    storedPageSettings.Margins.Left = CInt(pRow.余白左)
-                    mintXn = CType(pRow.ページ内日数, Int32)
+                    storedPageSettings.Margins.Top = pRow.余白上
+                    storedPageSettings.Margins.Bottom = pRow.余白下
+                    storedPageSettings.Margins.Right = pRow.余白右
+                    storedPageSettings.Margins.Left = pRow.余白左
+                    mintXn = pRow.ページ内日数
                     Dim computedfontstyle As FontStyle = FontStyle.Regular
                     If pRow.フォント太字 Then
                         computedfontstyle = computedfontstyle Or FontStyle.Bold
@@ -1544,7 +1522,7 @@ Public Class frmPrint
                         computedfontstyle = computedfontstyle Or FontStyle.Italic
                     End If
                     mFont = New System.Drawing.Font(pRow.フォント名称, pRow.フォントサイズ, computedfontstyle)
-                    mintGyokan = CType(pRow.行間, Integer)
+                    mintGyokan = pRow.行間
                     storedPrinterSettings.PrinterName = pRow.印字プリンタ
                 Catch ex As Exception
                     pRow.CancelEdit()
