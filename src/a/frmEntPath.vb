@@ -64,7 +64,7 @@ Friend Class frmEntPath
 
             lblShippei.Text = objShippeiRow.疾病名称
             lblNissuu.Text = objShippeiRow.入院日数.ToString
-            Call msubClearGrid(CInt(objShippeiRow.入院日数))
+            Call msubClearGrid(objShippeiRow.入院日数)
             vsfGld.Enabled = True
             mrowShippei = objShippeiRow
             mintCol = -1
@@ -118,15 +118,15 @@ Friend Class frmEntPath
         Next i
 
         ' 1つの分類名につき2行
-        vsfGld.Rows = (2 * CM_InitBunruiSu) + 1
+        vsfGld.Rows = (CM_InitItemSu * CM_InitBunruiSu) + 1
         For i = 1 To CM_InitBunruiSu
-            For j = 1 To 2
+            For j = 1 To CM_InitItemSu
                 With vsfGld
-                    .Row = ((i - 1) * 2) + j
-                    .Col = 1
+                    .Row = ((i - 1) * CM_InitItemSu) + j
+                    .Col = CM_col分類名称
                     .CellAlignment = C1.Win.C1FlexGrid.Classic.AlignmentSettings.flexAlignCenterCenter
                     .Text = "<" & i.ToString & ">"
-                    .Col = 0
+                    .Col = CM_col分類コード
                     .Text = "<" & i.ToString & ">"
                     For k = 2 To .Cols - 1
                         .Col = k
@@ -145,8 +145,8 @@ Friend Class frmEntPath
         vsfGld.TopRow = 1
         vsfGld.LeftCol = 2
 
-        ' This matches CM_InitBunruiSu. The next placeholder added is "<9>".
-        mintMaxBunruiSu = 8
+        ' The next placeholder added is "<9>".
+        mintMaxBunruiSu = CM_InitBunruiSu
         mClip.ClipType = ""
         mClip.ClipBunrui = ""
         mClip.ClipCode = ""
@@ -208,14 +208,14 @@ Friend Class frmEntPath
         ' 最終行に行を追加する
         ' 1つの分類名につき2行
         With vsfGld
-            For i = 1 To 2
+            For i = 1 To CM_InitItemSu
                 .Rows = .Rows + 1
                 .Row = .Rows - 1
-                .Col = 1
+                .Col = CM_col分類名称
                 .CellAlignment = C1.Win.C1FlexGrid.Classic.AlignmentSettings.flexAlignCenterCenter
-                .Text = "<" & (mintMaxBunruiSu).ToString & ">"
-                .Col = 0
-                .Text = "<" & CStr((mintMaxBunruiSu)) & ">"
+                .Text = "<" & mintMaxBunruiSu.ToString & ">"
+                .Col = CM_col分類コード
+                .Text = "<" & mintMaxBunruiSu.ToString & ">"
 
             Next i
         End With
@@ -365,7 +365,7 @@ Friend Class frmEntPath
             blnSelected = Not ((vsfGld.get_TextMatrix(mintRow, CM_col分類コード) Like "<*>"))
         End If
 
-        If mintCol = 1 Then
+        If mintCol = CM_col分類名称 Then
             '分類名のとき
 
             mnuSelectBunrui.Visible = True
@@ -589,7 +589,7 @@ FUNC_END:
 
 
         mblnUpdate = True
-        If mintCol = 1 Then
+        If mintCol = CM_col分類名称 Then
             mClip.ClipType = "B"
             mClip.ClipBunrui = ""
             Call msubGetBunruiBlock(mintRow, intStartRow, intEndRow)
@@ -636,7 +636,7 @@ FUNC_END:
     Private Sub mnuCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCopy.Click
 
         ' Copy of a whole category is not offered. Only the origin cell is recorded.
-        If mintCol = 1 Then     '挿入・削除不可
+        If mintCol = CM_col分類名称 Then     '挿入・削除不可
         Else
             mClip.ClipType = "I"
             mClip.ClipBunrui = vsfGld.get_TextMatrix(mintRow, CM_col分類コード)
@@ -653,7 +653,7 @@ FUNC_END:
         Const FLG_LAST_ROW As Boolean = True
         Dim i As Integer
         Dim j As Integer
-        Dim intCol As Integer
+        Dim intRow As Integer
         Dim strCode() As String
         Dim strText() As String
         Dim strCodeKoumoku() As String
@@ -664,7 +664,7 @@ FUNC_END:
         ' Category paste resets the target block to two rows and inserts ClipRows-2 more after
         ' mintRow before writing. For example, a 4-row clip inserts two rows so the block has 4
         ' rows.
-        If mintCol = 1 Then
+        If mintCol = CM_col分類名称 Then
             Call msubClearBunrui()
             For i = 0 To mClip.ClipRows - 1
                 If i >= 2 Then
@@ -677,14 +677,13 @@ FUNC_END:
             For i = 0 To mClip.ClipRows - 1
                 strCodeKoumoku = Split(strCode(i), Chr(9))
                 strTextKoumoku = Split(strText(i), Chr(9))
-                ' Despite its name, intCol is the target row index.
-                intCol = i + mintRow
+                intRow = i + mintRow
                 For j = 0 To UBound(strCodeKoumoku)
                     ' If the last written row is the grid's last row, a new placeholder category
                     ' is appended, as in msubEditBunruiGrid.
-                    blnLast = intCol = (vsfGld.Rows - 1)
-                    vsfGld.set_TextMatrix(intCol, 2 * j, strCodeKoumoku(j))
-                    vsfGld.set_TextMatrix(intCol, (2 * j) + 1, strTextKoumoku(j))
+                    blnLast = intRow = (vsfGld.Rows - 1)
+                    vsfGld.set_TextMatrix(intRow, 2 * j, strCodeKoumoku(j))
+                    vsfGld.set_TextMatrix(intRow, (2 * j) + 1, strTextKoumoku(j))
                 Next j
             Next i
             If blnLast = FLG_LAST_ROW Then
@@ -717,7 +716,7 @@ FUNC_END:
         Dim strBunrui As String
 
         msubRecoverColor()
-        If mintCol <> 1 Then
+        If mintCol <> CM_col分類名称 Then
             vsfGld.RemoveItem(mintRow)
             mintCol = -1
             mintRow = 1
@@ -937,7 +936,7 @@ FUNC_END:
             mrowShippei = objShippeiRow
             lblShippei.Text = objShippeiRow.疾病名称
             lblNissuu.Text = objShippeiRow.入院日数.ToString
-            vsfGld.Cols = (2 * CInt(objShippeiRow.入院日数)) + (CM_col分類名称 + 1)
+            vsfGld.Cols = (2 * objShippeiRow.入院日数) + (CM_col分類名称 + 1)
             Call msubDispPath(objShippeiRow.診療科目コード, objShippeiRow.疾病コード)
             vsfGld.Enabled = True
             mintCol = -1
@@ -946,7 +945,6 @@ FUNC_END:
             mnuSave.Enabled = True
             mnuSaveAs.Enabled = True
             mnuPrint.Enabled = True
-            mnuEdit.Enabled = True
             Me.ContextMenu = ContextMenu1
             mblnUpdate = False
         End If
@@ -1059,10 +1057,10 @@ FUNC_END:
 
             lblShippei.Text = objShippeiRow.疾病名称
             lblNissuu.Text = objShippeiRow.入院日数.ToString
-            vsfGld.Cols = (2 * CInt(objShippeiRow.入院日数)) + (CM_col分類名称 + 1)
+            vsfGld.Cols = (2 * objShippeiRow.入院日数) + (CM_col分類名称 + 1)
 
             vsfGld.Row = 0
-            For i = 1 To CInt(objShippeiRow.入院日数)
+            For i = 1 To objShippeiRow.入院日数
                 vsfGld.Col = (2 * i) + 1
                 vsfGld.Text = i.ToString & "日目"
                 vsfGld.CellAlignment = Classic.AlignmentSettings.flexAlignCenterCenter
@@ -1070,7 +1068,7 @@ FUNC_END:
 
             vsfGld.AutoSizeCols(0, vsfGld.Cols - 1, 0)
             ' Hides code columns 0, 2, ..., 2n. Cols is 2n+2, so the last column, 2n+1, is text.
-            For i = 0 To CInt(objShippeiRow.入院日数)
+            For i = 0 To objShippeiRow.入院日数
                 vsfGld.set_ColWidth(2 * i, 0)
             Next i
 
@@ -1171,7 +1169,7 @@ FUNC_END:
         mblnUpdate = True
         msubRecoverColor()
 
-        If mintCol = 1 Then     '挿入・削除不可
+        If mintCol = CM_col分類名称 Then     '挿入・削除不可
             Call msubClearBunrui()
         Else
             vsfGld.set_TextMatrix(mintRow, mintCol - 1, "")
@@ -1193,7 +1191,7 @@ FUNC_END:
     ''' </summary>
     Private Sub msubClearBunrui()
 
-        Dim varBunrui As String
+        Dim strBunrui As String
         Dim intStartRow As Integer
         Dim intEndRow As Integer
 
@@ -1206,17 +1204,17 @@ FUNC_END:
         Call msubGetBunruiBlock(mintRow, intStartRow, intEndRow)
         intBunruiSu = 0
         For i = 1 To mintRow - 1
-            If vsfGld.get_TextMatrix(i, 0) <> varBunrui Then
+            If vsfGld.get_TextMatrix(i, CM_col分類コード) <> strBunrui Then
                 intBunruiSu = intBunruiSu + 1
-                varBunrui = vsfGld.get_TextMatrix(i, 0)
+                strBunrui = vsfGld.get_TextMatrix(i, CM_col分類コード)
             End If
         Next i
         intBunruiSu = intBunruiSu + 1
 
         For i = intStartRow To intEndRow
             If i <= (intStartRow + 1) Then
-                vsfGld.set_TextMatrix(i, 0, "<" & intBunruiSu.ToString & ">")
-                vsfGld.set_TextMatrix(i, 1, "<" & intBunruiSu.ToString & ">")
+                vsfGld.set_TextMatrix(i, CM_col分類コード, "<" & intBunruiSu.ToString & ">")
+                vsfGld.set_TextMatrix(i, CM_col分類名称, "<" & intBunruiSu.ToString & ">")
                 For j = 2 To vsfGld.Cols - 1
                     vsfGld.set_TextMatrix(i, j, "")
                 Next j
@@ -1267,14 +1265,14 @@ FUNC_END:
                         ' to the block's first row. For example, with a block in rows 5-7, a click
                         ' on row 7 walks up to 4 and sets row 5. Paste, insert and delete of a
                         ' category all assume mintRow is that first row.
-                        If MouseCol = 1 Then
+                        If MouseCol = CM_col分類名称 Then
                             intMaxRow = MouseRow
 
-                            strText = vsfGld.get_TextMatrix(MouseRow, 1)
+                            strText = vsfGld.get_TextMatrix(MouseRow, CM_col分類名称)
 
                             ' This compares names in column 1, not codes, and stops at row 0 so
                             ' the header is never taken as part of a block.
-                            Do While vsfGld.get_TextMatrix(intMaxRow, 1) = strText
+                            Do While vsfGld.get_TextMatrix(intMaxRow, CM_col分類名称) = strText
                                 intMaxRow = (intMaxRow - 1)
                                 If intMaxRow = 0 Then
                                     Exit Do
@@ -1296,7 +1294,7 @@ FUNC_END:
 
                         mblnMouseDown = True
                     End If
-                ElseIf MouseCol > 1 Then
+                ElseIf MouseCol > CM_col分類名称 Then
                     ' *****************************
                     ' 列が選択されている
                     '以前の青アミ削除
@@ -1346,7 +1344,7 @@ FUNC_END:
         If mintRow > 0 Then
             Call mnuEdit_Select(Nothing, Nothing)
             Select Case mintCol
-                Case 1
+                Case CM_col分類名称
                     '分類の選択
                     If mnuSelectBunrui.Enabled = FLG_OK Then
                         objBunruiForm = New frmSelectBunrui
@@ -1432,10 +1430,10 @@ FUNC_END:
         Dim i As Integer
         Dim strBunrui As String
 
-        strBunrui = vsfGld.get_TextMatrix(pintTargetRow, 0)
+        strBunrui = vsfGld.get_TextMatrix(pintTargetRow, CM_col分類コード)
 
         For i = pintTargetRow To 0 Step -1
-            If vsfGld.get_TextMatrix(i, 0) <> strBunrui Then
+            If vsfGld.get_TextMatrix(i, CM_col分類コード) <> strBunrui Then
                 Exit For
             End If
         Next i
@@ -1444,7 +1442,7 @@ FUNC_END:
         ' 0. The block therefore starts one row below that.
         pintStartRow = i + 1
         For i = pintTargetRow To vsfGld.Rows - 1
-            If vsfGld.get_TextMatrix(i, 0) <> strBunrui Then
+            If vsfGld.get_TextMatrix(i, CM_col分類コード) <> strBunrui Then
                 Exit For
             End If
         Next i
@@ -1542,7 +1540,7 @@ FUNC_END:
 
         Call msubRecoverColor()
         ' 項目挿入時
-        If mintCol > 1 Then
+        If mintCol > CM_col分類名称 Then
             strBunrui = vsfGld.get_TextMatrix(mintRow, CM_col分類コード)
             strBunruiName = vsfGld.get_TextMatrix(mintRow, CM_col分類名称)
             ' msubInsertRow copies the category of the row above. When that row is the header or
@@ -1572,7 +1570,7 @@ FUNC_END:
             ' 分類挿入時
             mintMaxBunruiSu = mintMaxBunruiSu + 1
 
-            strText = "<" & (mintMaxBunruiSu).ToString & ">"
+            strText = "<" & mintMaxBunruiSu.ToString & ">"
             ' Both AddItem calls insert at mintRow, so the two placeholder rows end up adjacent
             ' above the clicked block.
             vsfGld.AddItem(strText & Chr(9) & strText, mintRow)
