@@ -17,14 +17,14 @@ Public Class frmSelectBunrui
         Me.DialogResult = Windows.Forms.DialogResult.No
     End Sub
 
-    Private Sub frmSelector_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSelectBunrui_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call msubSetListBox()
 
     End Sub
 
     Private Sub msubSetListBox()
         Dim i As Integer
-        Dim L As System.Windows.Forms.ListViewItem
+        Dim item As System.Windows.Forms.ListViewItem
         With modPublic.gmyDB.パス分類名マスタ.DefaultView
             .Sort = "[パス分類コード]"
             .RowFilter = ""
@@ -32,11 +32,11 @@ Public Class frmSelectBunrui
             Me.lvwTable.BeginUpdate()
             Me.lvwTable.Items.Clear()
             For i = 0 To .Count - 1
-                L = New System.Windows.Forms.ListViewItem
-                L.Text = CType(.Item(i).Row, Cpath.パス分類名マスタRow).パス分類コード
-                L.Tag = CType(.Item(i).Row, Cpath.パス分類名マスタRow)
-                L.SubItems.Add(CType(.Item(i).Row, Cpath.パス分類名マスタRow).パス分類名)
-                Me.lvwTable.Items.Add(L)
+                item = New System.Windows.Forms.ListViewItem
+                item.Text = CType(.Item(i).Row, Cpath.パス分類名マスタRow).パス分類コード
+                item.Tag = CType(.Item(i).Row, Cpath.パス分類名マスタRow)
+                item.SubItems.Add(CType(.Item(i).Row, Cpath.パス分類名マスタRow).パス分類名)
+                Me.lvwTable.Items.Add(item)
             Next i
             Me.lvwTable.EndUpdate()
         End With

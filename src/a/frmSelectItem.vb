@@ -34,7 +34,7 @@ Public Class frmSelectItem
     Private Sub msubFillListView(ByVal pintSelIndex As Integer)
         Dim objView As DataView
         Dim item As ListViewItem
-        Dim strCnt As String
+        Dim strKana As String
         Dim i As Integer
 
 
@@ -43,43 +43,43 @@ Public Class frmSelectItem
         '　カナをセット
         Select Case pintSelIndex
             Case 0	        '全体
-                strCnt = ""
+                strKana = ""
             ' Index 1 is the blank spacer in lstKana, so the list keeps its current rows. The case
             ' numbers must match the order of lstKana's items.
             Case 1	        '(区分行)
                 Exit Sub
             Case 2	        'あ行
-                strCnt = "ｱ"
+                strKana = "ｱ"
             Case 3	        'か行
-                strCnt = "ｶ"
+                strKana = "ｶ"
             Case 4	        'さ行
-                strCnt = "ｻ"
+                strKana = "ｻ"
             Case 5	        'た行
-                strCnt = "ﾀ"
+                strKana = "ﾀ"
             Case 6	        'な行
-                strCnt = "ﾅ"
+                strKana = "ﾅ"
             Case 7	        'は行
-                strCnt = "ﾊ"
+                strKana = "ﾊ"
             Case 8	        'ま行
-                strCnt = "ﾏ"
+                strKana = "ﾏ"
             Case 9	        'や行
-                strCnt = "ﾔ"
+                strKana = "ﾔ"
             Case 10	        'ら行
-                strCnt = "ﾗ"
+                strKana = "ﾗ"
             Case 11	        'わ行
-                strCnt = "ﾜ"
+                strKana = "ﾜ"
             Case Else
                 Exit Sub
         End Select
 
         'レコードをフィルター
-        Dim strF As String = "[パス分類コード] = '" & Replace(mstrBunruiCD, "'", "''") & "'"
-        If strCnt <> "" Then
+        Dim strFilter As String = "[パス分類コード] = '" & Replace(mstrBunruiCD, "'", "''") & "'"
+        If strKana <> "" Then
             ' Equality, not a prefix match: only rows whose kana column holds exactly this one
             ' character are shown.
-            strF = strF & " And [項目名カナ] = '" & strCnt & "'"
+            strFilter = strFilter & " And [項目名カナ] = '" & strKana & "'"
         End If
-        objView.RowFilter = strF
+        objView.RowFilter = strFilter
         'ソートさせる
         objView.Sort = "[パス項目コード]"
 

@@ -92,7 +92,7 @@ Public Class frmSelectShippei
             dvView.RowFilter = strFilter
             ' This replaces the RowFilter on the shared DefaultView of the pathway table. When
             ' mflgAll is True the view is left untouched.
-            Return IIf(dvView.Count > 0, True, False)
+            Return dvView.Count > 0
         End If
     End Function
 
@@ -171,12 +171,12 @@ Public Class frmSelectShippei
 
     Private Sub cmdUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUpdate.Click
         'データ更新のため、疾病登録画面を表示
-        Dim x As New frmEntShippei
+        Dim frm As New frmEntShippei
         Me.cmdOK.Enabled = False
         ' Update is enabled only after a department is chosen, so this holds its code.
-        x.mstrInitKamokuCd = Me.cboKamokuCD.Text
-        x.ShowDialog()
-        x.Dispose()
+        frm.mstrInitKamokuCd = Me.cboKamokuCD.Text
+        frm.ShowDialog()
+        frm.Dispose()
         'データ更新に伴い、リストビュー内容再表示
         Call frmSelectShippei_Load(Nothing, Nothing)
         If Me.cboKamokuCD.SelectedIndex <> -1 Then
