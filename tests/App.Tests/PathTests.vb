@@ -1,4 +1,4 @@
-''' <summary>The pathway editor frmEntPath, each job through its own menus and the grid.</summary>
+''' <summary>The pathway editor frmEntPath, each command through its own menus and the grid.</summary>
 Public Class PathTests
 
     <Fact>
