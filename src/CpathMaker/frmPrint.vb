@@ -129,7 +129,6 @@ Public Class frmPrint
     Private Sub cmdPageSetUp_Click(ByVal  sender As System.Object, ByVal  e As System.EventArgs) Handles cmdPageSetUp.Click
         PageSetupDialog1.ShowHelp = False
         PageSetupDialog1.ShowNetwork = True
-        Dim pagesettings As New PageSettings
         ' doc is a separate PrintDocument, so the dialog edits its settings and not
         ' PrintDocument1's. The results reach storedPageSettings and storedPrinterSettings only
         ' when OK is pressed.
