@@ -64,6 +64,7 @@ Friend Class frmEntPath
 
             lblShippei.Text = objShippeiRow.疾病名称
             lblNissuu.Text = objShippeiRow.入院日数.ToString
+            Call msubRecoverColor()
             Call msubClearGrid(objShippeiRow.入院日数)
             vsfGld.Enabled = True
             mrowShippei = objShippeiRow
@@ -936,6 +937,7 @@ FUNC_END:
             mrowShippei = objShippeiRow
             lblShippei.Text = objShippeiRow.疾病名称
             lblNissuu.Text = objShippeiRow.入院日数.ToString
+            Call msubRecoverColor()
             vsfGld.Cols = (2 * objShippeiRow.入院日数) + (CM_col分類名称 + 1)
             Call msubDispPath(objShippeiRow.診療科目コード, objShippeiRow.疾病コード)
             vsfGld.Enabled = True

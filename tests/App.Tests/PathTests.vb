@@ -17,10 +17,16 @@ Public Class PathTests
             Assert.True(.get_ColWidth(21) > 0)
         End With
         Assert.Equal("肺炎", frm.lblShippei.Text)
-        ' A disease of 0 days gets 14.
+        ' A disease of 0 days gets 14; the highlight on a row the new grid lacks is given back first.
+        ChooseBunrui(frm, 15, "B2")
+        ClickCell(frm.vsfGld, 18, 3)
         NewPath(frm, 1)
         Assert.Equal(30, frm.vsfGld.Cols)
         Assert.Equal("14日目", frm.vsfGld.get_TextMatrix(0, 29))
+        frm.fileMenu.PerformSelect()
+        ClickCell(frm.vsfGld, 1, 1)
+        frm.mnuEdit.PerformSelect()
+        Assert.True(frm.mnuSelectBunrui.Enabled)
         frm.Dispose()
     End Sub
 
